@@ -42,6 +42,7 @@ Public Class WebForm1
         '-------------------------------
         N_Header()
         N_Footer()
+        If Request.Form("yesno") IsNot Nothing Then CheckYesNo()
     End Sub
 
     Private Sub N_Header()

@@ -40,4 +40,20 @@ Public Class PageTests
             Assert.Matches("name=""" & button & """ value=""[^""]*"" disabled=""disabled""", page)
         Next
     End Sub
+
+    <Fact>
+    Public Sub AnsweringYesWritesItAndEnablesThePage()
+        Dim page = PostBack(Form, ShowBox(), "yesno", "Yes")
+        Assert.StartsWith("Button - Yes - Selected<", page)
+        Assert.DoesNotContain("disabled", page)
+        Assert.DoesNotContain("name=""yesno""", page)
+    End Sub
+
+    <Fact>
+    Public Sub EachAnswerWritesItsOwnLineAndNoOtherValueDoes()
+        Dim box = ShowBox()
+        Assert.StartsWith("Button - No - Selected<", PostBack(Form, box, "yesno", "No"))
+        Assert.StartsWith("Button - Cancel - Selected<", PostBack(Form, box, "yesno", "Cancel"))
+        Assert.DoesNotContain("Selected", PostBack(Form, box, "yesno", "Maybe"))
+    End Sub
 End Class
