@@ -133,6 +133,7 @@ Public Class WebForm1
         ' NBox is added only while handling this click, so it is absent from the next postback
         ' unless it is added again.
         Panel1.Controls.Add(NBox)
+        NBox.MyScript()
 
 
 

@@ -56,4 +56,14 @@ Public Class PageTests
         Assert.StartsWith("Button - Cancel - Selected<", PostBack(Form, box, "yesno", "Cancel"))
         Assert.DoesNotContain("Selected", PostBack(Form, box, "yesno", "Maybe"))
     End Sub
+
+    <Fact>
+    Public Sub TheBoxComesWithTheDragHelperBoundToItsTitleBar()
+        Dim first = GetPage(Form)
+        Assert.DoesNotContain("Drag", first)
+        Dim page = PostBack(Form, first, "Button1", "Show Message Box")
+        Assert.Single(Regex.Matches(page, "var Drag = \{"))
+        Assert.True(page.IndexOf("var Drag") > page.IndexOf("id=""dragbar"""))
+        Assert.Matches("var Drag = \{.*Drag\.init\(document\.getElementById\('dragbar'\), ", page)
+    End Sub
 End Class

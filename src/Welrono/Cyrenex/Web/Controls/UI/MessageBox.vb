@@ -929,6 +929,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                                 "return e;" & _
                              "}" & _
                              "};" & _
+                             "Drag.init(document.getElementById('dragbar'), document.getElementById('dragbar').closest('div'));" & _
                              "</script>"
             ' Startup scripts are written at the end of the form, after the box's markup.
             If Not Page.IsStartupScriptRegistered("Startup") Then
