@@ -2,9 +2,11 @@
 ''' Reaches the site that tests/run serves at the address in SITE_URL, as a browser does.
 ''' </summary>
 Module Site
+    Private ReadOnly Url As String = Environment.GetEnvironmentVariable("SITE_URL")
+
     Function GetPage(path As String) As String
         Using client As New WebClient
-            Return client.DownloadString(Environment.GetEnvironmentVariable("SITE_URL") & path)
+            Return client.DownloadString(Url & path)
         End Using
     End Function
 
@@ -18,7 +20,7 @@ Module Site
         Next
         fields(name) = value
         Using client As New WebClient
-            Dim reply = client.UploadValues(Environment.GetEnvironmentVariable("SITE_URL") & path, fields)
+            Dim reply = client.UploadValues(Url & path, fields)
             Return Text.Encoding.UTF8.GetString(reply)
         End Using
     End Function
