@@ -36,21 +36,22 @@ Public Class ControlTests
     <Fact>
     Public Sub HeaderAndFooterDefaults()
         Dim header = Section(Page, "header-unset"), footer = Section(Page, "footer-unset")
+        Dim headerSet = Section(Page, "header-set"), footerSet = Section(Page, "footer-set")
         For Each message In {"No Top Right Message to display ..!", "No Anchor Text to display ..!",
                           "No Bottom Right Message to display ..!"}
             Assert.Contains(message, header)
         Next
         Assert.Contains("No Left Side Msg to display ..!", footer)
         Assert.Contains("No Right Side Msg to display ..!", footer)
-        Assert.Contains(">Go</a>", Section(Page, "header-set"))
-        Assert.Contains(">                       West</span>", Section(Page, "footer-set"))
+        Assert.Contains(">Go</a>", headerSet)
+        Assert.Contains(">                       West</span>", footerSet)
         For Each unsetPart In {header, footer}
             Assert.Contains("height:8px;width:250px;", unsetPart)
         Next
-        For Each givenPart In {Section(Page, "header-set"), Section(Page, "footer-set")}
+        For Each givenPart In {headerSet, footerSet}
             Assert.Contains("height:1px;width:10px;", givenPart)
         Next
         Assert.DoesNotContain("<img", header)
-        Assert.Contains("<img src=""b.gif""", Section(Page, "header-set"))
+        Assert.Contains("<img src=""b.gif""", headerSet)
     End Sub
 End Class
