@@ -8,7 +8,7 @@
         <hr id="box-mode0" />
         <w:MessageBox runat="server" MB_IDYes="m0" MB_Image="d.gif" MB_Width="10" MB_ButtonWidth="5" />
         <hr id="box-mode1" />
-        <w:MessageBox runat="server" MB_Button="1" MB_IDYes="m1" />
+        <w:MessageBox ID="box1" runat="server" MB_Button="1" MB_IDYes="m1" />
         <hr id="box-mode4" />
         <w:MessageBox runat="server" MB_Button="4" MB_IDYes="m4" MB_ButtonYesText="Fine" />
         <hr id="box-mode2" />

@@ -195,8 +195,8 @@ Public Class Footer
         If FOOTERLeftSideTextFont_Col.IsEmpty Then FOOTERLeftSideTextFont_Col = Color.Black
         If FOOTERRightSideTextFont_Col.IsEmpty Then FOOTERRightSideTextFont_Col = Color.Black
         If FOOTER_TextFont_Name Is Nothing Then FOOTER_TextFont_Name = "Verdana"
-        ' Only negative sizes are replaced, so a size of 0 is passed on unchanged.
-        If FOOTER_TextFont_Size < 0 Then FOOTER_TextFont_Size = 10
+        ' A size below 1, including the unset 0, becomes 10.
+        If FOOTER_TextFont_Size < 1 Then FOOTER_TextFont_Size = 10
         If Not FOOTER_TextFont_Bold Then FOOTER_TextFont_Bold = False
     End Sub
 
@@ -273,7 +273,8 @@ Public Class Footer
 
     Protected Overrides Sub AddAttributesToRender(ByVal writer As HtmlTextWriter)
         MyBase.AddAttributesToRender(writer)
-        writer.AddAttribute(HtmlTextWriterAttribute.Id, "showimage")
+        ' The base has already written the id of a control that has an ID of its own.
+        If ID Is Nothing Then writer.AddAttribute(HtmlTextWriterAttribute.Id, "showimage")
     End Sub
 
 End Class

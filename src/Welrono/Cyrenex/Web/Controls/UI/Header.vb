@@ -345,8 +345,8 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
             If (HEADER_TextFont_Name Is Nothing) Then
                 HEADER_TextFont_Name = "Verdana"
             End If
-            ' Only negatives are replaced, so 0 is kept and passed on as the font size.
-            If (HEADER_MessageFont_Size < 0) Then
+            ' A size below 1, including the unset 0, becomes 10.
+            If (HEADER_MessageFont_Size < 1) Then
                 HEADER_MessageFont_Size = 10
             End If
             If (HEADER_TitleFont_Bold = False) Then
@@ -578,8 +578,9 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
         Protected Overrides Sub AddAttributesToRender(ByVal writer As HtmlTextWriter)
 
             MyBase.AddAttributesToRender(writer)
-            ' Added after the base attributes, and the value is the same for every instance.
-            writer.AddAttribute(HtmlTextWriterAttribute.Id, "showimage")
+            ' The same value for every instance without an ID; the base has already written the
+            ' id of a control that has an ID of its own.
+            If ID Is Nothing Then writer.AddAttribute(HtmlTextWriterAttribute.Id, "showimage")
         End Sub
 #End Region
 

@@ -496,8 +496,8 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
             If MB_ImageBorder_Style = -1 Then MB_ImageBorder_Style = BorderStyle.None
             If MB_Border_Style = -1 Then MB_Border_Style = BorderStyle.None
             If MB_MessageFont_Name Is Nothing Then MB_MessageFont_Name = "Verdana"
-            ' Only negative sizes take the default of 10; 0 passes through unchanged.
-            If MB_MessageFont_Size < 0 Then MB_MessageFont_Size = 10
+            ' Sizes below 1, including the unset 0, take the default of 10.
+            If MB_MessageFont_Size < 1 Then MB_MessageFont_Size = 10
             If MB_MessageFont_Style = False Then MB_MessageFont_Style = False
             If MB_ImageHide = False Then MB_ImageHide = False
             ' Title sizes below 1 become 10 points.
@@ -773,15 +773,15 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
         End Sub
         Protected Overrides Sub AddAttributesToRender(ByVal writer As System.Web.UI.HtmlTextWriter)
             MyBase.AddAttributesToRender(writer)
-            ' The outer div always gets the id showimage, whatever the control's own ID is, so
-            ' client script must use that name to reach the box.
-            writer.AddAttribute(HtmlTextWriterAttribute.Id, "showimage")
+            ' The outer div gets the id showimage unless the control has an ID of its own, which
+            ' the base has already written.
+            If ID Is Nothing Then writer.AddAttribute(HtmlTextWriterAttribute.Id, "showimage")
 
             ' Absolute positioning with z-index 9999 lifts the box above ordinary page content.
             ' For MB_Left "250" and MB_Top "300" the style begins Z-INDEX: 9999; LEFT:250px and
             ' contains TOP: 300px. The progid filter is an Internet Explorer-only CSS extension
             ' that other browsers ignore.
-            writer.AddAttribute(HtmlTextWriterAttribute.Style, "Z-INDEX: 9999; LEFT:" + strLeft & "px; WIDTH:" + strLeft & "px; POSITION: absolute; TOP: " & strTop + "px; filter:progid:DXImageTransform.Microsoft.Shadow(color='MB_Box_Shadow_Color', direction='135,' strength='3;""")
+            writer.AddAttribute(HtmlTextWriterAttribute.Style, "Z-INDEX: 9999; LEFT:" + strLeft & "px; WIDTH:" & intMB_Width & "px; POSITION: absolute; TOP: " & strTop + "px; filter:progid:DXImageTransform.Microsoft.Shadow(color='" & ColorTranslator.ToHtml(MB_Box_Shadow_Color) & "', direction='135', strength='3');")
         End Sub
         ''' <summary>
         ''' Enables or disables the listed web controls under a form, a Panel or a Page. An argument
@@ -792,7 +792,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
             Dim ctlForm As Control
             Dim ctlForm2 As Control
             Dim strValue As String = ctlPageForm.ToString()
-            If TypeOf ctlPageForm Is HtmlControls.HtmlForm Or TypeOf ctlPageForm Is Panel Or strValue.IndexOf("MultiPage") = 1 Or strValue.IndexOf("PageView") = 1 Then
+            If TypeOf ctlPageForm Is HtmlControls.HtmlForm Or TypeOf ctlPageForm Is Panel Or strValue.IndexOf("MultiPage") > -1 Or strValue.IndexOf("PageView") > -1 Then
                 ctlForm = ctlPageForm
             ElseIf TypeOf ctlPageForm Is System.Web.UI.Page Then
                 ctlForm = ctlPageForm
@@ -819,7 +819,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                     ' Only Panels and the name matches above are walked into. Children of any
                     ' other container are left as they are. That includes this MessageBox, so its
                     ' own buttons keep working while the rest of the form is switched off.
-                    If TypeOf ctlForm2 Is Panel Or strValue.IndexOf("MultiPage") = 1 Or strValue.IndexOf("PageView") = 1 Then _
+                    If TypeOf ctlForm2 Is Panel Or strValue.IndexOf("MultiPage") > -1 Or strValue.IndexOf("PageView") > -1 Then _
                       SetEnabledAll(bEnabled, ctlForm2)
                 End If
             Next
