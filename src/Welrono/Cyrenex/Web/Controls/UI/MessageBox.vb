@@ -535,7 +535,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
             tlabel.CssClass = strCssTitle
             ChildCell.Controls.Add(tlabel)
             ' The title cell gets the ID dragbar so it can be passed as the handle to Drag.init
-            ' from MyScript, with the showimage div as the root that moves.
+            ' from MyScript, with the box's outer div as the root that moves.
             ChildCell.ID = "dragbar"
             ' Five columns match the widest button row, mode 3: Approve, spacer, Cancel, spacer,
             ' Ignore.
