@@ -22,7 +22,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
         Private strButtonYes As String
         Private strButtonNo As String
         Private strButtonCancel As String
-        Private strButtonWidth As Integer
+        Private intButtonWidth As Integer
         Private strMB_IDYes As String
         Private strMB_IDNo As String
         Private strMB_IDCancel As String
@@ -313,10 +313,10 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
         End Property
         Public Property MB_ButtonWidth() As Integer
             Get
-                Return strButtonWidth
+                Return intButtonWidth
             End Get
             Set(ByVal Value As Integer)
-                strButtonWidth = Value
+                intButtonWidth = Value
             End Set
         End Property
         Public Property MB_Width() As Integer
@@ -473,7 +473,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                 If strButtonCancel Is Nothing Then strButtonCancel = "Ignore"
             End If
             ' Any value under 5, including the unset 0, becomes a 70 pixel button width.
-            If strButtonWidth < 5 Then strButtonWidth = 70
+            If intButtonWidth < 5 Then intButtonWidth = 70
             ' Unset or tiny sizes get defaults: a width under 10 becomes 250, a height under 1
             ' becomes 8, and an icon side under 5 becomes 36 pixels.
             If intMB_Width < 10 Then intMB_Width = 250
@@ -662,7 +662,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                 ' there.
                 ButtonOK.ID = strMB_IDYes
                 ButtonOK.Text = strButtonYes
-                ButtonOK.Width = strButtonWidth
+                ButtonOK.Width = intButtonWidth
                 ButtonOK.Style.Add("CURSOR", "hand")
                 ChildCell.Controls.Add(ButtonOK)
                 ChildRow.Cells.Add(ChildCell)
@@ -691,7 +691,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                 ButtonYes.Font.Bold = MB_ButtonFontBold
                 ButtonYes.ID = strMB_IDYes
                 ButtonYes.Text = strButtonYes
-                ButtonYes.Width = strButtonWidth
+                ButtonYes.Width = intButtonWidth
                 ButtonYes.Style.Add("CURSOR", "hand")
                 ChildCell.Controls.Add(ButtonYes)
                 ChildRow.Cells.Add(ChildCell)
@@ -727,9 +727,9 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                 ButtonNo.Font.Bold = MB_ButtonFontBold
                 ButtonNo.ID = strMB_IDNo
                 ButtonNo.Text = strButtonNo
-                ButtonNo.Width = strButtonWidth
-                ButtonNo.Attributes("WIDTH") = strButtonWidth.ToString
-                ButtonNo.Attributes("HEIGHT") = strButtonWidth.ToString
+                ButtonNo.Width = intButtonWidth
+                ButtonNo.Attributes("WIDTH") = intButtonWidth.ToString
+                ButtonNo.Attributes("HEIGHT") = intButtonWidth.ToString
                 ButtonNo.Style.Add("CURSOR", "hand")
                 ChildCell.Controls.Add(ButtonNo)
                 ChildRow.Cells.Add(ChildCell)
@@ -764,7 +764,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
                     ButtonCancel.Font.Bold = MB_ButtonFontBold
                     ButtonCancel.ID = strMB_IDCancel
                     ButtonCancel.Text = strButtonCancel
-                    ButtonCancel.Width = strButtonWidth
+                    ButtonCancel.Width = intButtonWidth
                     ButtonCancel.Style.Add("CURSOR", "hand")
                     ChildCell.Controls.Add(ButtonCancel)
                     ChildRow.Cells.Add(ChildCell)
