@@ -38,7 +38,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
         Dim HEADERBottomTextFont_Col As System.Drawing.Color
         Dim HEADERHyperLinkFont_Col As System.Drawing.Color
         Dim HEADER_TextFont_Name As String
-        Dim HEADER_TitleFont_Bold As Boolean
+        Dim HEADER_TextFont_Bold As Boolean
         ''' <summary>
         ''' Integer fields start at 0, and OnInit replaces values under its thresholds, so 0 means
         ''' "use the default".
@@ -100,10 +100,10 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
         End Property
         Public Property HEADER_TextFontBold() As Boolean
             Get
-                Return HEADER_TitleFont_Bold
+                Return HEADER_TextFont_Bold
             End Get
             Set(ByVal Value As Boolean)
-                HEADER_TitleFont_Bold = Value
+                HEADER_TextFont_Bold = Value
             End Set
         End Property
         Public Property HEADER_ImageBorderStyle() As System.Web.UI.WebControls.BorderStyle
@@ -349,8 +349,8 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
             If (HEADER_MessageFont_Size < 1) Then
                 HEADER_MessageFont_Size = 10
             End If
-            If (HEADER_TitleFont_Bold = False) Then
-                HEADER_TitleFont_Bold = False
+            If (HEADER_TextFont_Bold = False) Then
+                HEADER_TextFont_Bold = False
             End If
             If (HEADER_ImageHide = False) Then
                 HEADER_ImageHide = False
@@ -530,7 +530,7 @@ Namespace Welrono.Cyrenex.Web.Controls.UI
             tblAnchorText.Font.Name = HEADER_TextFont_Name
             tblAnchorText.Font.Size = HEADER_MessageFont_Size
             ' Same value as HEADER_TextFontBold, which the labels use.
-            tblAnchorText.Font.Bold = HEADER_TitleFont_Bold
+            tblAnchorText.Font.Bold = HEADER_TextFont_Bold
 
             tblc.Controls.Add(tblAnchorText)
             tblrAnchor.Cells.Add(tblc)
